@@ -7,7 +7,7 @@ service mariadb start
 mariadb -e "CREATE DATABASE IF NOT EXISTS news CHARACTER SET utf8mb4; CREATE USER IF NOT EXISTS news@localhost IDENTIFIED BY 'news'; GRANT ALL ON news.* TO news@localhost;"
 mariadb news < db/schema.sql
 run=/tmp/news-site
-pkill -f "fastcgi-mono-server4.*$run" || true
+pkill -f "fastcgi-mono-server4.*tcp:127.0.0.1:9000" && sleep 1 || true
 [ -f $run/nginx.pid ] && nginx -c $run/nginx.conf -s stop 2>/dev/null || true
 mkdir -p $run
 cat > $run/nginx.conf <<CONF
