@@ -58,6 +58,10 @@ Partial Class Feed_News_Add
 
     End Sub
 
+    Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
+        dbcnn.Close()
+    End Sub
+
     Sub GetSection()
         Dim ListSection As New List(Of News_SectionData)
         ListSection = ManageBackOffice.News_ListSection(dbutil, dbcnn, -1)
