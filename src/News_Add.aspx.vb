@@ -259,6 +259,8 @@ Partial Class Feed_News_Add
 
         Catch ex As Exception
             tx.Rollback()
+            lbValidShop.Text = Server.HtmlEncode(ex.Message)
+            GoTo com
         End Try
 
 
@@ -348,6 +350,8 @@ com:
 
         Catch ex As Exception
             tx.Rollback()
+            lbValidShop.Text = Server.HtmlEncode(ex.Message)
+            GoTo com
         End Try
 
 

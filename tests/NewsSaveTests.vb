@@ -107,6 +107,25 @@ Public Class NewsSaveTests
         Assert.Equal("2", CheckedShops(form))
     End Sub
 
+    'A title longer than its column makes the database refuse the save and the update.
+    <Fact>
+    Public Sub RefusedSaveOrUpdateStaysOnFormWithMessage()
+        Dim client As HttpClient = SignedIn()
+        Dim title As String = "Refused " & Guid.NewGuid().ToString("N")
+        Dim response As HttpResponseMessage = SaveNews(client, title & New String("x"c, 300), "", 0)
+        Assert.Equal("/News_Add.aspx", response.RequestMessage.RequestUri.AbsolutePath)
+        Assert.Contains("Data too long for column", Text(response))
+        SaveNews(client, title, "", 0)
+        Dim url As String = EditUrl(client, title)
+        Dim form As Dictionary(Of String, String) = Fields(Text(GetPage(client, url)))
+        form("txtNewsName") = title & New String("x"c, 300)
+        form("btnUpdate") = "Update"
+        response = Post(client, url, form)
+        Assert.Equal(url, response.RequestMessage.RequestUri.PathAndQuery.TrimStart("/"c))
+        Assert.Contains("Data too long for column", Text(response))
+        Assert.Equal(url, EditUrl(client, title))
+    End Sub
+
     <Fact>
     Public Sub SavingWithNoShopSavesNothing()
         Dim client As HttpClient = SignedIn()
