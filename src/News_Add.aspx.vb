@@ -63,7 +63,7 @@ Partial Class Feed_News_Add
     End Sub
 
     Sub GetSection()
-        Dim ListSection As New List(Of News_SectionData)
+        Dim ListSection As List(Of News_SectionData)
         ListSection = ManageBackOffice.News_ListSection(dbutil, dbcnn, -1)
 
         ddlSection1.DataTextField = "SectionTitle"
@@ -76,7 +76,7 @@ Partial Class Feed_News_Add
     End Sub
 
     Sub GetCategory()
-        Dim ListCategory As New List(Of News_CategoryData)
+        Dim ListCategory As List(Of News_CategoryData)
         ListCategory = ManageBackOffice.News_ListCategory(dbutil, dbcnn, CInt(ddlSection1.SelectedValue), -1)
 
         ddlCategory.DataTextField = "CategoryTitle"
@@ -89,7 +89,7 @@ Partial Class Feed_News_Add
     End Sub
 
     Sub GetShop()
-        Dim ListShop As New List(Of Shop_Data)
+        Dim ListShop As List(Of Shop_Data)
 
         ListShop = ManageBackOffice.ListShop(dbutil, dbcnn)
 
@@ -100,14 +100,14 @@ Partial Class Feed_News_Add
     End Sub
 
     Sub GetNews()
-        Dim ds As New List(Of News_ContentData)
+        Dim ds As List(Of News_ContentData)
 
         ds = ManageBackOffice.News_ListContent(dbutil, dbcnn, -1, -1, ContentID, -1, 1)
-        txtNewsName.Text = ds(0).Title.ToString
-        txtNewsTitle.Text = ds(0).Description.ToString
+        txtNewsName.Text = ds(0).Title
+        txtNewsTitle.Text = ds(0).Description
         ddlSection1.SelectedValue = CStr(ds(0).SectionID)
         ddlCategory.SelectedValue = CStr(ds(0).CategoryID)
-        FCKeditor1.Value = ds(0).Detail.ToString
+        FCKeditor1.Value = ds(0).Detail
 
 
         If IsDate(ds(0).StartPublished) Then
@@ -132,7 +132,7 @@ Partial Class Feed_News_Add
     End Sub
 
     Sub GetNewsLink()
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim msg As String = ""
 
         dt = ClsNews.GetNewsLink(dbutil, dbcnn, ContentID)
@@ -151,7 +151,7 @@ Partial Class Feed_News_Add
     End Sub
 
     Protected Sub ddlSection1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlSection1.SelectedIndexChanged
-        Dim ListCategory As New List(Of News_CategoryData)
+        Dim ListCategory As List(Of News_CategoryData)
         Dim sectionID As Integer
 
         If ddlSection1.SelectedValue = "" Then
@@ -212,7 +212,7 @@ Partial Class Feed_News_Add
             dt.Rows.Add(r)
         End If
 
-        Dim DateArr(2) As String
+        Dim DateArr() As String
         DateArr = txtStartDate.Text.Split("/")
 
         StartDate = New Date(DateArr(2), DateArr(1), DateArr(0))
@@ -313,7 +313,7 @@ com:
             dt.Rows.Add(r)
         End If
 
-        Dim DateArr(2) As String
+        Dim DateArr() As String
         DateArr = txtStartDate.Text.Split("/")
 
         StartDate = New Date(DateArr(2), DateArr(1), DateArr(0))
