@@ -23,7 +23,7 @@ Public Class NewsAddTests
             For Each shop As Match In shops
                 Assert.Contains("checked=""checked""", shop.Value)
             Next
-            Assert.Equal(Today, Fields(html)("txtStartDate"))
+            Assert.Equal(TodayText, Fields(html)("txtStartDate"))
         Next
     End Sub
 

@@ -55,7 +55,7 @@ Public Class NewsSaveTests
         Assert.Equal(Detail, form("FCKeditor1"))
         Assert.Equal("1", form("ddlSection1"))
         Assert.Equal("2", form("ddlCategory"))
-        Assert.Equal(Today, form("txtStartDate"))
+        Assert.Equal(TodayText, form("txtStartDate"))
         Assert.Equal("31/01/2099", form("txtEndDate"))
         Assert.Equal("0", form("rdoActivate"))
         Assert.Equal("2", CheckedShops(form))

@@ -3,7 +3,7 @@
 
 Public Module Site
     Public Const Root As String = "http://127.0.0.1:8080/"
-    Public ReadOnly Today As String = Date.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+    Public ReadOnly TodayText As String = Date.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
 
     Public Function NewVisitor() As HttpClient
         Return New HttpClient(New HttpClientHandler With {.CookieContainer = New Net.CookieContainer}) With {.BaseAddress = New Uri(Root)}
